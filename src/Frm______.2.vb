@@ -7,8 +7,6 @@ Partial Public Class mFrmモニター明細
 
 #Region "パブリック　変数　（抽出共通）"
 
-    Const C_商品 As Integer = 10
-    Const C_担当 As Integer = 11
     '＋———————————————————————————————＋
     '｜     変数定義                    ｜
     '＋———————————————————————————————＋

@@ -9,10 +9,6 @@ Partial Public Class mFrmモニター明細
 
     '---取得
 
-    ''' <summary>
-    ''' Last flag index cleared by subTable_Chk_Clear.
-    ''' </summary>
-    Private Const C_商品 As Integer = 10
 
     '---接続
 

@@ -6,10 +6,6 @@ Partial Public Class mFrmモニター明細
 
     '区分選択
 
-    ''' <summary>
-    ''' This is an index into gPara取得T, and the same index selects GYO in subTRTZT_Item.
-    ''' </summary>
-    Private Const C_商品 As Integer = 10
     '============================================================================================================================
     '
     '   表示処理順序

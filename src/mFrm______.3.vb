@@ -26,7 +26,6 @@ Partial Public Class mFrmモニター明細
         Dim blnGetFlag As Boolean       '指定指定フラグ
     End Structure
 
-    Private Const C_商品 As Integer = 10
 
     '===============================================================================================
     '処  理  名：指定項目ORDER設定(URTZM)
