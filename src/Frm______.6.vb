@@ -245,11 +245,11 @@ Partial Public Class mFrmモニター明細
                     Case 28
                     Case 29
                         If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND " & " NVL(A.DENPR , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
                         Else
                             If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 9 Then
                             Else
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
                             End If
                         End If
 

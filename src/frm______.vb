@@ -411,11 +411,11 @@ Partial Public Class mFrmモニター明細
 
                     Case 29
                         If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DATA13 , 0) = " & gPara基本(Get_No).lngFrom
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & gPara基本(Get_No).lngFrom
                         Else
                             If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9 Then
                             Else
-                                mstrSQLM_Where = mstrSQLM_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
                             End If
                         End If
 

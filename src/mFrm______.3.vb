@@ -470,11 +470,11 @@ Partial Public Class mFrmモニター明細
 
                         Case 29 '行№
                             If .lngFrom = .lngTo Then
-                                mstrSQLM_Where &= "  AND  NVL(A.DATA13 , 0) = " & .lngFrom
+                                mstrSQLT_Where &= "  AND  NVL(A.DATA13 , 0) = " & .lngFrom
                             Else
                                 If .lngFrom = 0 And .lngTo >= 9 Then
                                 Else
-                                    mstrSQLM_Where &= "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
+                                    mstrSQLT_Where &= "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & .lngFrom & " AND " & .lngTo
                                 End If
                             End If
 
