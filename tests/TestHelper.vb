@@ -9,7 +9,7 @@ Imports MySqlConnector
 Public MustInherit Class DBTest
 
     Protected ReadOnly mstrLog As String = Path.Combine(Application.StartupPath, "log", "Frm.log")
-    Protected mintMsgBox As Integer         ' 閉じたメッセージボックスの数
+    Protected mlstMsgBox As New List(Of String)     ' 閉じたメッセージボックスの本文
 
     Protected Sub New()
         For Each strTable As String In {"SITZM", "URTZM", "IDOTZ", "HACFL", "HACYU", "TNATZ", "TRTZM", "SITZT", "URTZT", "TRTZT", "BUMON", "BUNRI", "SYOHN"}
@@ -48,7 +48,7 @@ Public MustInherit Class DBTest
 
     ''' <summary>
     ''' 呼出し側と同じく、画面を作り subPara_new の後に条件を渡して ShowDialog する。
-    ''' 出たメッセージボックスはタイマーで閉じ、数を mintMsgBox に残す。
+    ''' 出たメッセージボックスはタイマーで閉じ、本文を mlstMsgBox に残す（Mono の MessageBoxForm の msgbox_text）。
     ''' </summary>
     Protected Function fncRun(ByVal sub条件 As Action(Of mFrmモニター明細)) As mFrmモニター明細
         Dim frm As New mFrmモニター明細
@@ -58,8 +58,9 @@ Public MustInherit Class DBTest
             AddHandler tmr.Tick, Sub()
                                      For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                          If frmOpen IsNot frm Then
+                                             Dim fldText = frmOpen.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                             mlstMsgBox.Add(If(fldText Is Nothing, frmOpen.Text, CStr(fldText.GetValue(frmOpen))))
                                              frmOpen.Close()
-                                             mintMsgBox += 1
                                          End If
                                      Next
                                  End Sub
