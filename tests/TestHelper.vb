@@ -15,7 +15,7 @@ Public MustInherit Class DBTest
         For Each strTable As String In {"SITZM", "URTZM", "IDOTZ", "HACFL", "HACYU", "TNATZ", "TRTZM", "SITZT", "URTZT", "TRTZT", "BUMON", "BUNRI", "SYOHN"}
             subSQL("DELETE FROM " & strTable)
         Next
-        File.Delete(mstrLog)
+        If File.Exists(mstrLog) Then File.Delete(mstrLog)
     End Sub
 
     Protected Shared Function fnc接続文字列() As String
