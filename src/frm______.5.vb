@@ -504,7 +504,6 @@ NextCnt:
             mstrSQLT_Where = mstrSQLT_Where & " AND ( A.DELDATE = 0 OR A.DELDATE = 99999999 )"
         End If
 
-        mstrSQLT_Where = " WHERE  A.KAISYA = " & gintIni会社 & " AND A.DELDATE = 0 "
 
 
         ' Sort columns are appended after this prefix.

@@ -7,12 +7,13 @@ Public Class TotalTests
     End Function
 
     <Fact>
-    Public Sub 仕入合計_36は8項目キーか行番号つき9項目キーで並べて返す()
+    Public Sub 仕入合計_36は8項目キーか行番号つき9項目キーで並べSIIRE_ERRで削除予定行も返す()
         subInsert("SITZT", "KAISYA,DELDATE,S_DATE,TENPO,DENP,GYO,TDKEI",
                   {1, 0, 20261202, 10, 1, 1, 100},
                   {1, 0, 20261202, 10, 1, 2, 200},
                   {1, 0, 20261201, 10, 2, 1, 300},
                   {1, 20261201, 20261201, 10, 3, 1, 400},
+                  {1, 99999999, 20261201, 10, 5, 1, 600},
                   {2, 0, 20261201, 10, 4, 1, 500})
         Dim sub合計 = Sub(f As mFrmモニター明細)
                         f.gintTABLE = 36
@@ -34,6 +35,12 @@ Public Class TotalTests
         Assert.Equal("KAISYA,S_DATE,TENPO,KUBN,SIIRE,SEQ,DDATE,DENP,GYO", fncキー(frm.gdtbOutTableT))
         Assert.Equal("2,1,1", fnc列(frm.gdtbOutTableT, "DENP"))
         Assert.Equal("300,100,200", fnc列(frm.gdtbOutTableT, "TDKEI"))
+
+        frm = fncRun(Sub(f)
+                         sub合計(f)
+                         f.gblnSIIRE_ERR = True
+                     End Sub)
+        Assert.Equal("2,5,1", fnc列(frm.gdtbOutTableT, "DENP"))
     End Sub
 
     <Fact>
