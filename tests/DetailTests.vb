@@ -211,10 +211,32 @@ Public Class DetailTests
                       End Function
 
         Assert.Equal("1", fncDENP(Sub(f) sub条件(f, 4, 70, 70)))
-        Assert.Equal("3,1,2", fncDENP(Sub(f) sub条件(f, 4, 0, 80, 1)))
+        Assert.Equal("1,2,3", fncDENP(Sub(f) sub条件(f, 4, 0, 80, 1)))
         Assert.Equal("2", fncDENP(Sub(f) sub条件(f, 5, 8, 8)))
         Assert.Equal("1", fncDENP(Sub(f) sub条件(f, 9, 5, 5)))
         Assert.Equal("2,3", fncDENP(Sub(f) sub条件(f, 9, 0, 0)))
+    End Sub
+
+    <Fact>
+    Public Sub 品番とカラーの条件は大文字小文字と末尾の空白を区別し引用符と円記号をそのまま比べる()
+        subInsert("SITZM", "KAISYA,MKUBN,DELDATE,HINBAN,COLOR,DENP",
+                  {1, 0, 0, "AB1", "RED", 1},
+                  {1, 0, 0, "AB1 ", "red", 2},
+                  {1, 0, 0, "B\1", "RED ", 3},
+                  {1, 0, 0, "O'K\", "RED", 4})
+        Dim fncDENP = Function(i As Integer, strValue As String) fnc列(fncRun(Sub(f)
+                                                                              f.gintTABLE = 36
+                                                                              f.gblnGeT明細 = True
+                                                                              f.gPara取得M(9).blnGetFlag = True
+                                                                              f.gPara基本(i).blnWhereFlag = True
+                                                                              f.gPara基本(i).strFrom = strValue
+                                                                              f.gPara基本(i).strTo = strValue
+                                                                          End Sub).gdtbOutTableM, "DENP")
+
+        Assert.Equal("1", fncDENP(31, "AB1"))
+        Assert.Equal("3", fncDENP(31, "B\1"))
+        Assert.Equal("4", fncDENP(31, "O'K\"))
+        Assert.Equal("1,4", fncDENP(35, "RED"))
     End Sub
 
     <Fact>

@@ -1,6 +1,8 @@
 ' Oracle のクライアント（System.Data.OracleClient）の代わり（スタブ）です。
 ' Oracle サーバーはここに無いため、MySqlConnector で MariaDB に渡します。
-' SQL はそのまま渡しますが、MariaDB が解さない Oracle の外部結合記号 (+) だけは LEFT JOIN に書き換えます。
+' SQL はそのまま渡しますが、MariaDB が解さない Oracle の外部結合記号 (+) は LEFT JOIN に書き換え、
+' 最後の ORDER BY は Oracle と同じく NULL を昇順で後、降順で先に並べるよう書き換えます。
+' 接続ごとに sql_mode に NO_BACKSLASH_ESCAPES を加え、Oracle と同じく \ を普通の文字として扱います。
 Imports MySqlConnector
 
 Namespace System.Data.OracleClient
@@ -25,6 +27,9 @@ Namespace System.Data.OracleClient
 
         Public Sub Open()
             mcnnMySql.Open()
+            Using cmdMySql As New MySqlCommand("SET SESSION sql_mode = CONCAT(@@sql_mode, ',NO_BACKSLASH_ESCAPES')", mcnnMySql)
+                cmdMySql.ExecuteNonQuery()
+            End Using
         End Sub
 
         Public Sub Close()
@@ -37,7 +42,7 @@ Namespace System.Data.OracleClient
         Public Property Connection As OracleConnection
 
         Public Function ExecuteReader() As OracleDataReader
-            Dim cmdMySql As New MySqlCommand(fnc外部結合変換(CommandText), Connection.mcnnMySql)
+            Dim cmdMySql As New MySqlCommand(fncNULL順変換(fnc外部結合変換(CommandText)), Connection.mcnnMySql)
             Return New OracleDataReader(cmdMySql.ExecuteReader())
         End Function
 
@@ -65,6 +70,15 @@ Namespace System.Data.OracleClient
                 End If
             Next
             Return strSQL.Substring(0, mtcFrom.Index) & "FROM " & strFrom & " WHERE " & strWhere
+        End Function
+
+        ' 最後の ORDER BY の各キー k を「k IS NULL, k」に、「k DESC」を「k IS NULL DESC, k DESC」にする。
+        Private Shared Function fncNULL順変換(ByVal strSQL As String) As String
+            Dim intOrder As Integer = strSQL.LastIndexOf("ORDER BY")
+            If intOrder < 0 Then Return strSQL
+
+            Dim strKey As String = Regex.Replace(strSQL.Substring(intOrder + 8), "([\w.]+)(\s+DESC)?", "$1 IS NULL$2, $1$2")
+            Return strSQL.Substring(0, intOrder + 8) & strKey
         End Function
     End Class
 
