@@ -493,8 +493,10 @@ Partial Public Class mFrmモニター明細
             If gPara取得M(i).blnGetFlag Then
                 For j = 1 To C_商品
                     Dim strName As String = mstr取得(i)
-                    mdtbDataM.Columns.Add(strName, GetType(Long))
-                    mdtbDataM.Columns(strName).DefaultValue = 0
+                    If Not mdtbDataM.Columns.Contains(strName) Then
+                        mdtbDataM.Columns.Add(strName, GetType(Long))
+                        mdtbDataM.Columns(strName).DefaultValue = 0
+                    End If
                 Next
             End If
         Next

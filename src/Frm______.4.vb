@@ -290,6 +290,7 @@ Partial Public Class mFrmモニター明細
             gobjCommDB.psbログ出力ERR("," & gstrPGMID, mstrSQLM, Nothing)
             gblnCancel = True
             FncDATA_GetM = -1
+            If drData IsNot Nothing AndAlso drData.IsClosed = False Then drData.Close()
             Exit Function
         End Try
 
@@ -325,6 +326,7 @@ Partial Public Class mFrmモニター明細
             gobjCommDB.psbログ出力ERR("," & gstrPGMID, mstrSQLT, Nothing)
             gblnCancel = True
             FncDATA_GetT = -1
+            If drData IsNot Nothing AndAlso drData.IsClosed = False Then drData.Close()
             Exit Function
         End Try
 
