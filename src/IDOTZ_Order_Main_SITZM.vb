@@ -112,7 +112,6 @@ Partial Public Class mFrmモニター明細
         '-----------------------------------------
         '---メインの処理を行う
         '-----------------------------------------
-        Dim lngKEN_CNT As Integer
 
         pbrsyori.Maximum = 6
         pbrsyori.Value = 1
@@ -145,7 +144,7 @@ Partial Public Class mFrmモニター明細
             End Select
 
             ' Returns 0 for no rows, the row count, or -1 on failure with gblnCancel set.
-            lngKEN_CNT = FncDATA_GetM()  '---データ取得
+            FncDATA_GetM()  '---データ取得
         End If
 
         pbrsyori.Value = 4
@@ -155,13 +154,13 @@ Partial Public Class mFrmモニター明細
             Select Case gintTABLE
                 Case 36 '--- ＳＩＴＺＭの作成
                     subMake_SQL_SITZT()
-                    lngKEN_CNT = FncDATA_GetT()  '---データ取得
+                    FncDATA_GetT()  '---データ取得
                 Case 34 '--- ＵＲＴＺＭの作成
                     subMake_SQL_URTZT()
-                    lngKEN_CNT = FncDATA_GetT()  '---データ取得
+                    FncDATA_GetT()  '---データ取得
                 Case 71 '-----売価移動用
                     subMake_SQL_TRTZT()
-                    lngKEN_CNT = FncDATA_GetT()  '---データ取得
+                    FncDATA_GetT()  '---データ取得
             End Select
         End If
 

@@ -49,7 +49,6 @@ Partial Public Class mFrmモニター明細
         ' The table must already exist, and the command and connection must be set, before either
         ' listing function is called; Clear on an unset table throws.
         Dim rtn As Boolean = True
-        Dim rtn_Excepiton As Exception
 
         Dim objRead As OracleDataReader = Nothing
         Dim strsql As String
@@ -94,7 +93,6 @@ Partial Public Class mFrmモニター明細
 
         Catch ex As Exception
 
-            rtn_Excepiton = ex
             ' On failure the SQL text is logged and False is returned; the table may be empty or
             ' partly loaded, so callers should check the return value rather than the row count.
             Me.gobjCommDB.psbログ出力ERR(Me.gstrPGMID, strsql, Nothing)
@@ -121,7 +119,6 @@ Partial Public Class mFrmモニター明細
     '----------------------------------------------------------------
     Public Function Fnc阿寒納入単価一覧表_Get() As Boolean
         Dim rtn As Boolean = True
-        Dim rtn_Excepiton As Exception
 
         Dim objRead As OracleDataReader = Nothing
         Dim strsql As String
@@ -163,7 +160,6 @@ Partial Public Class mFrmモニター明細
 
         Catch ex As Exception
 
-            rtn_Excepiton = ex
             Me.gobjCommDB.psbログ出力ERR(Me.gstrPGMID, strsql, Nothing)
             rtn = False
 

@@ -140,8 +140,7 @@ Partial Public Class mFrmモニター明細
         ' stores appends " AND A.TENPO BETWEEN 100 AND 199", while From 0 and To 99999 appends
         ' nothing.
         For LL As Integer = 1 To 30
-            Dim IntIndex As Integer = LL
-            If gPara基本(IntIndex).blnWhereFlag Then
+            If gPara基本(LL).blnWhereFlag Then
                 ' Visual Basic Select Case never falls through, so an empty Case such as 2 or 30
                 ' does nothing. A flag set at those indices adds no filter, and each column is
                 ' filtered only by the index whose Case holds code.
@@ -151,47 +150,47 @@ Partial Public Class mFrmモニター明細
                         ' S_DATE, TENPO, SIIRE and TANTO are compared without NVL, so a row with a
                         ' null there drops out under any filter on that column. TNMTNO, KUBN, DENP
                         ' and DDATE below count a null as 0 and pass a range that starts at 0.
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 99999999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
                                 ' With From greater than To, the BETWEEN matches no rows.
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 2
                     Case 3
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 99999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO  BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO  BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 4
                     Case 5
                     Case 6
                     Case 7
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 999999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 8
                     Case 9
                     Case 10
                     Case 11
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 9999999999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9999999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 12
@@ -200,31 +199,31 @@ Partial Public Class mFrmモニター明細
                     Case 15
                     Case 16
                     Case 17
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0) = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 9999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 18
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0) = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 99 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 19
                     Case 20
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0) = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 99999999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 21
@@ -232,24 +231,24 @@ Partial Public Class mFrmモニター明細
                     Case 23
                     Case 24
                     Case 25
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0) = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 99999999 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
                     Case 26
                     Case 27
                     Case 28
                     Case 29
-                        If gPara基本(IntIndex).lngFrom = gPara基本(IntIndex).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR , 0) = " & CStr(gPara基本(IntIndex).lngFrom)
+                        If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR , 0) = " & CStr(gPara基本(LL).lngFrom)
                         Else
-                            If gPara基本(IntIndex).lngFrom = 0 And gPara基本(IntIndex).lngTo >= 9 Then
+                            If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & CStr(gPara基本(IntIndex).lngFrom) & " AND " & CStr(gPara基本(IntIndex).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
                             End If
                         End If
 

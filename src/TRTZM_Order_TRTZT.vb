@@ -214,14 +214,12 @@ Partial Public Class mFrmモニター明細
     '============================================================================================================================
     Private Sub subTRTZT_Where()
         Dim i As Integer
-        Dim Get_No As Integer
         Dim lngFrom As Long
         Dim lngTo As Long
         ' gPara基本 must have entries up to index 30. Indexes with no case below, or an empty case,
         ' add no condition.
         For i = 1 To 30
-            Get_No = i
-            If gPara基本(Get_No).blnWhereFlag = True Then
+            If gPara基本(i).blnWhereFlag = True Then
                 Select Case i
                     Case 30
                         '　　　なにもしない
@@ -232,16 +230,16 @@ Partial Public Class mFrmモニター明細
                         Else
                             ' Equal bounds give an equality test. Otherwise a BETWEEN is used, and
                             ' if From is greater than To, BETWEEN matches no rows.
-                            If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & gPara基本(Get_No).lngFrom
+                            If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE = " & gPara基本(i).lngFrom
                             Else
                                 ' A range from 0 up to the column's top value means everything is
                                 ' allowed, so no condition is added. Each case uses its own top
                                 ' value (99999999, 99999, 999 and so on), matching that column's
                                 ' width.
-                                If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 99999999 Then
+                                If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999999 Then
                                 Else
-                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  A.S_DATE BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                                 End If
                             End If
                         End If
@@ -253,19 +251,19 @@ Partial Public Class mFrmモニター明細
                             ' partway through one day and end partway through another. With S_DATE
                             ' 101 to 102 and UTIME 930 to 1700, the bounds are 101000930 and
                             ' 102001700.
-                            lngFrom = gPara基本(1).lngFrom * 1000000 + gPara基本(Get_No).lngFrom
-                            lngTo = gPara基本(1).lngTo * 1000000 + gPara基本(Get_No).lngTo
+                            lngFrom = gPara基本(1).lngFrom * 1000000 + gPara基本(i).lngFrom
+                            lngTo = gPara基本(1).lngTo * 1000000 + gPara基本(i).lngTo
                             mstrSQLT_Where = mstrSQLT_Where & "  AND  (A.S_DATE * 1000000) + A.UTIME  BETWEEN " & lngFrom & " AND " & lngTo
                         Else
                             '　　　なにもしない
                         End If
                     Case 3
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 99999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TENPO  BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     Case 4
@@ -283,33 +281,33 @@ Partial Public Class mFrmモニター明細
                     Case 10
                         'OK
                     Case 11
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO = " & gPara基本(i).lngFrom
                         Else
                             ' TANTO, KYAKU and TNMTNO hold values of up to 13 digits, so their
                             ' full-range top value is 9999999999999.
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9999999999999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999999999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.TANTO BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     Case 12
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9999999999999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999999999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYAKU BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
 
                     Case 13
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  A.KYKSO BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
 
@@ -319,23 +317,23 @@ Partial Public Class mFrmモニター明細
                         ' From here on the column is wrapped in NVL, so a null counts as 0 and is
                         ' matched by a range that starts at 0. The earlier cases compare the bare
                         ' column, so null values never match them.
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.REGNO, 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     Case 16
                         '　　      なし
                     Case 17
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9999999999999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9999999999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.TNMTNO , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     ' Type 0 filters on the KUBN range. Any other type builds an IN list from the
@@ -344,12 +342,12 @@ Partial Public Class mFrmモニター明細
                         '区分選択
                         If gintKUBN_Type = 0 Then
                             '伝票区分
-                            If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & gPara基本(Get_No).lngFrom
+                            If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0) = " & gPara基本(i).lngFrom
                             Else
-                                If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 99 Then
+                                If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99 Then
                                 Else
-                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                    mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.KUBN , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                                 End If
                             End If
                         Else
@@ -370,12 +368,12 @@ Partial Public Class mFrmモニター明細
                     Case 19
                         '　　　なし
                     Case 20
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 99999999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DENP , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     Case 21
@@ -387,12 +385,12 @@ Partial Public Class mFrmモニター明細
                     Case 24
                         '　　　なし
                     Case 25
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 99999999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DDATE , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
                     Case 26
@@ -400,22 +398,22 @@ Partial Public Class mFrmモニター明細
                     Case 27
                         '　　　なし
                     Case 28
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN , 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN , 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 999 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN, 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DKUBN, 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
 
                     Case 29
-                        If gPara基本(Get_No).lngFrom = gPara基本(Get_No).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & gPara基本(Get_No).lngFrom
+                        If gPara基本(i).lngFrom = gPara基本(i).lngTo Then
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0) = " & gPara基本(i).lngFrom
                         Else
-                            If gPara基本(Get_No).lngFrom = 0 And gPara基本(Get_No).lngTo >= 9 Then
+                            If gPara基本(i).lngFrom = 0 And gPara基本(i).lngTo >= 9 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & gPara基本(Get_No).lngFrom & " AND " & gPara基本(Get_No).lngTo
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND  NVL(A.DATA13 , 0 ) BETWEEN " & gPara基本(i).lngFrom & " AND " & gPara基本(i).lngTo
                             End If
                         End If
 
