@@ -151,22 +151,22 @@ Partial Public Class mFrmモニター明細
                         ' null there drops out under any filter on that column. TNMTNO, KUBN, DENP
                         ' and DDATE below count a null as 0 and pass a range that starts at 0.
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
                                 ' With From greater than To, the BETWEEN matches no rows.
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.S_DATE BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 2
                     Case 3
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO  BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TENPO  BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 4
@@ -174,11 +174,11 @@ Partial Public Class mFrmモニター明細
                     Case 6
                     Case 7
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.SIIRE BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 8
@@ -186,11 +186,11 @@ Partial Public Class mFrmモニター明細
                     Case 10
                     Case 11
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9999999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " A.TANTO BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 12
@@ -200,30 +200,30 @@ Partial Public Class mFrmモニター明細
                     Case 16
                     Case 17
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0) = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0) = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.TNMTNO , 0 ) BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 18
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0) = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0) = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.KUBN , 0 ) BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 19
                     Case 20
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0) = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0) = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENP , 0 ) BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 21
@@ -232,11 +232,11 @@ Partial Public Class mFrmモニター明細
                     Case 24
                     Case 25
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0) = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0) = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 99999999 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DDATE , 0 ) BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
                     Case 26
@@ -244,11 +244,11 @@ Partial Public Class mFrmモニター明細
                     Case 28
                     Case 29
                         If gPara基本(LL).lngFrom = gPara基本(LL).lngTo Then
-                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR , 0) = " & CStr(gPara基本(LL).lngFrom)
+                            mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR , 0) = " & gPara基本(LL).lngFrom
                         Else
                             If gPara基本(LL).lngFrom = 0 And gPara基本(LL).lngTo >= 9 Then
                             Else
-                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & CStr(gPara基本(LL).lngFrom) & " AND " & CStr(gPara基本(LL).lngTo)
+                                mstrSQLT_Where = mstrSQLT_Where & "  AND " & " NVL(A.DENPR  , 0 ) BETWEEN " & gPara基本(LL).lngFrom & " AND " & gPara基本(LL).lngTo
                             End If
                         End If
 
@@ -442,7 +442,7 @@ Partial Public Class mFrmモニター明細
         mstrSQLM_From = " FROM  TNATZ A "
         ' WHERE always opens with the company and DELDATE = 0, so every later filter can start
         ' with AND. Rows with a nonzero DELDATE never show.
-        mstrSQLM_Where = " WHERE  A.KAISYA = " & CStr(gintIni会社) & " AND A.DELDATE = 0 "
+        mstrSQLM_Where = " WHERE  A.KAISYA = " & gintIni会社 & " AND A.DELDATE = 0 "
 
         ' The order string already ends in ORDER BY, so subTNATZ_Order has to add at least one
         ' column or the statement is invalid.
