@@ -135,7 +135,7 @@ Partial Public Class mFrmモニター明細
                     subMake_SQL_HACFL()
                 Case 33 '--- ＨＡＣＹＵの作成
                     subMake_SQL_HACYU()
-                Case 331 '--- ＨＡＣＹャの作成
+                Case 331 '--- ＨＡＣＹＵ＿ＳＫの作成
                     subMake_SQL_HACYU_SK()
                 Case 39 '--- ＴＮＡＴＺの作成
                     subMake_SQL_TNATZ()

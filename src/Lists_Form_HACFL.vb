@@ -241,7 +241,7 @@ Partial Public Class mFrmモニター明細
 
     End Sub
 
-    Private Sub mFrm集計_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub mFrmモニター明細_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "抽出処理 Ver(" & Me.ProductVersion & ")"
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
@@ -301,7 +301,7 @@ Partial Public Class mFrmモニター明細
         gintIni検索 = CInt(gobjCommDB.Xml初期設定.Xml検索)
     End Sub
 
-    Private Sub mFrm集計_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub mFrmモニター明細_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ' The IN lists are built before the forced-exit check, so they are set even when the form
         ' closes immediately.
         SubWhereIn_TBSMK_Set()
@@ -341,7 +341,7 @@ Partial Public Class mFrmモニター明細
         Me.Close()
     End Sub
 
-    Private Sub mFrm集計_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub mFrmモニター明細_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' On a forced exit the common end routine is skipped and only the cancel flag is raised.
         If mbln強制終了 Then
             gblnCancel = True

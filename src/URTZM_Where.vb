@@ -11,8 +11,7 @@ Partial Public Class mFrmモニター明細
     '''     モニターWHERE文作成
     ''' </summary>
     ''' -----------------------------------------------------------------------------
-    Private Sub subURTZM_Where( _
-                )
+    Private Sub subURTZM_Where()
 
         Dim intCnt As Integer
         Dim lngStart As Long
